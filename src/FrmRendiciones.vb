@@ -181,7 +181,6 @@ Public Class FrmRendiciones
                     End If
 
                     Me.lblTotalCobrados.Text = $"Total Rendiciones: {Math.Round(monto, 2):c}"
-                    Me.btnConfirmar.Enabled = False
                     Me.btnExportar.Visible = True
                     ActualizarEstadoExportar()
 
@@ -194,6 +193,7 @@ Public Class FrmRendiciones
                     Catch ex As Exception
                         MessageBox.Show($"El archivo se procesó correctamente, pero ocurrió un error al exportar los resultados.{vbCrLf}{vbCrLf}Puede volver a exportarlos manualmente con el botón ""Exportar Resultados"".{vbCrLf}{vbCrLf}Detalle: {ex.Message}", "Error al exportar", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     End Try
+                    Me.btnConfirmar.Enabled = False
 
                     'Renombrar Archivo a procesado
                     For Each archivo As String In Cls.ArchivosAProcesar
@@ -279,6 +279,7 @@ Public Class FrmRendiciones
                 Me.dgvConvenio.DataSource = Cls.lstArchivoRespBco
             End Try
         Else
+            Me.dgvConvenio.DataSource = Cls.lstArchivoRespBco
             Return False
         End If
     End Function
@@ -416,6 +417,7 @@ Public Class FrmRendiciones
                                                           x.FacturaId = ref.FacturaId)
                     Cls.lstArchivoRespBco.Remove(item)
                 Next
+                Me.dgvConvenio.DataSource = New SortList(Of ArchivoRespBco)(Cls.lstArchivoRespBco)
                 ActualizarTotales()
                 My.Computer.Clipboard.SetText(texto)
                 MessageBox.Show("Actualizacion exitosa, en el portapapeles quedo el detalle, haga Ctrl + V en un blog de notas", "Atencion")
