@@ -11,6 +11,7 @@ Public Class FrmRendiciones
     Dim toolTipExportar As New ToolTip
     Dim _motivoExportarDeshabilitado As String = ""
     Dim _tooltipExportarVisible As Boolean = False
+    Dim _rendicionProcesada As Boolean = False
 
     Sub New()
         ' Llamada necesaria para el diseñador.
@@ -76,7 +77,7 @@ Public Class FrmRendiciones
                 Me.lblError.Visible = True
                 Me.lblError.Text = "No Confirmados: " & CantErrorConfir & " Cliente"
             End If
-            Me.btnConfirmar.Enabled = True
+            Me.btnConfirmar.Enabled = Not _rendicionProcesada
         End If
 
     End Sub
@@ -99,6 +100,7 @@ Public Class FrmRendiciones
     Private Sub VaciarRegistros()
         Me.btnConfirmar.Enabled = False
         Me.btnExportar.Visible = False
+        _rendicionProcesada = False
 
         Cls.lstLibroDiario = Nothing
         Cls.lstSaldoAFavor = Nothing
@@ -172,6 +174,7 @@ Public Class FrmRendiciones
 
 
                 If ok Then
+                    _rendicionProcesada = True
                     ' Reversions listed in mensajeError were already committed without them. They
                     ' are written to the log file rather than undoing the settlement.
                     If Not String.IsNullOrWhiteSpace(mensajeError) Then
@@ -379,12 +382,13 @@ Public Class FrmRendiciones
 
     ''' <summary>
     ''' This runs on every DataSource change, including the temporary rebinding during exports and
-    ''' the Nothing binding in VaciarRegistros.
+    ''' the Nothing binding in VaciarRegistros. Once the settlement is posted, confirmation stays
+    ''' disabled until the next import.
     ''' </summary>
     Private Sub dgvConvenio_DataBindingComplete(sender As Object, e As DataGridViewBindingCompleteEventArgs) Handles dgvConvenio.DataBindingComplete
 
         If Not (Me.dgvConvenio.RowCount = 0) Then
-            Me.btnConfirmar.Enabled = True
+            Me.btnConfirmar.Enabled = Not _rendicionProcesada
             Me.btnBuscarDuplicado.Enabled = True
             Pintar()
         Else

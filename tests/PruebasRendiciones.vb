@@ -118,4 +118,25 @@ Public Class PruebasRendiciones
         Assert.Empty(Consultar("SELECT id FROM cobros WHERE factura_id = @p0 UNION ALL SELECT id FROM saldos_a_favor WHERE factura_id = @p0 " &
                                "UNION ALL SELECT id FROM libro_diario WHERE factura_id = @p0", f))
     End Sub
+
+    <Fact>
+    Public Sub TrasConfirmarUnaExportacionNoVuelveAHabilitarConfirmar()
+        Dim f = CrearFactura("Vera, Noe", "33000444", 100)
+        Using frm As New FrmRendiciones, contestador As New Timer With {.Interval = 50}
+            ' Answers each message box Yes, the progress form left alone.
+            AddHandler contestador.Tick, Sub() Application.OpenForms.Cast(Of Form).Where(Function(x) x.GetType.Name.Contains("MessageBox")).ToList.ForEach(Sub(x) x.DialogResult = DialogResult.Yes)
+            contestador.Start()
+            frm.Show()
+            Dim cls = CType(GetType(FrmRendiciones).GetField("Cls", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frm), ClsRendiciones)
+            cls.LeerArchivos({Archivo($"D;15/12/2026;{f};100.00;A;", $"D;15/12/2026;{f};40.00;R;Sin fondos")})
+            CType(frm.Controls("dgvConvenio"), DataGridView).DataSource = New SortList(Of ArchivoRespBco)(cls.lstArchivoRespBco)
+            Dim confirmar = CType(frm.Controls("btnConfirmar"), Button)
+            confirmar.PerformClick()
+            Assert.Equal(0D, Saldo(f))
+            Assert.False(confirmar.Enabled)
+
+            CType(GetType(FrmRendiciones).GetProperty("mnuNoConfExcel", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frm), ToolStripMenuItem).PerformClick()
+            Assert.False(confirmar.Enabled)
+        End Using
+    End Sub
 End Class
