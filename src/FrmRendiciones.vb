@@ -184,6 +184,7 @@ Public Class FrmRendiciones
                     End If
 
                     Me.lblTotalCobrados.Text = $"Total Rendiciones: {Math.Round(monto, 2):c}"
+                    Me.btnConfirmar.Enabled = False
                     Me.btnExportar.Visible = True
                     ActualizarEstadoExportar()
 
@@ -196,7 +197,6 @@ Public Class FrmRendiciones
                     Catch ex As Exception
                         MessageBox.Show($"El archivo se procesó correctamente, pero ocurrió un error al exportar los resultados.{vbCrLf}{vbCrLf}Puede volver a exportarlos manualmente con el botón ""Exportar Resultados"".{vbCrLf}{vbCrLf}Detalle: {ex.Message}", "Error al exportar", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     End Try
-                    Me.btnConfirmar.Enabled = False
 
                     'Renombrar Archivo a procesado
                     For Each archivo As String In Cls.ArchivosAProcesar
