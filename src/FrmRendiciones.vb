@@ -59,7 +59,7 @@ Public Class FrmRendiciones
         Dim totalConfirmado As Decimal = Cls.lstArchivoRespBco.Where(Function(l) l.EsUnaReversion = False AndAlso l.Confirmado = "SI").Sum(Function(l) l.Importe)
         Me.lblTotalConfir.Text = $"Total Rendiciones: {Math.Round(totalConfirmado, 2):c}"
 
-        Dim lstReversiones = Cls.lstArchivoRespBco.Where(Function(l) l.EsUnaReversion = True AndAlso l.Confirmado = "SI").Select(Function(l) l).ToList
+        Dim lstReversiones = Cls.lstArchivoRespBco.Where(Function(l) l.EsUnaReversion = True AndAlso l.Confirmado = "SI").ToList
         Dim totalReversiones = lstReversiones.Sum(Function(x) x.Importe)
         Me.lblTotalReversiones.Text = $"Total Reversiones: {Math.Round(totalReversiones, 2):c}"
 
@@ -83,7 +83,7 @@ Public Class FrmRendiciones
     End Sub
 
     Private Sub ActualizarColumnaNroTarjetaNuevo()
-        Dim hayTarjetaNueva = If(Cls.lstArchivoRespBco IsNot Nothing AndAlso Cls.lstArchivoRespBco.Exists(Function(x) Not String.IsNullOrWhiteSpace(x.NroTarjetaNuevo)), True, False)
+        Dim hayTarjetaNueva = Cls.lstArchivoRespBco IsNot Nothing AndAlso Cls.lstArchivoRespBco.Exists(Function(x) Not String.IsNullOrWhiteSpace(x.NroTarjetaNuevo))
         Me.colNroTarjetaNuevo.Visible = hayTarjetaNueva
     End Sub
 
@@ -334,7 +334,7 @@ Public Class FrmRendiciones
     End Sub
 
     Private Sub ActualizarEstadoExportar()
-        Dim hayNoConfirmados = If(Cls.lstArchivoRespBco IsNot Nothing AndAlso Cls.lstArchivoRespBco.Exists(Function(x) x.Confirmado = "NO" OrElse (Not x.EsUnaReversion AndAlso x.DescripcionConfirmacion.Length > 0)), True, False)
+        Dim hayNoConfirmados = Cls.lstArchivoRespBco IsNot Nothing AndAlso Cls.lstArchivoRespBco.Exists(Function(x) x.Confirmado = "NO" OrElse (Not x.EsUnaReversion AndAlso x.DescripcionConfirmacion.Length > 0))
         Dim haySaldosAFavor = (Cls.lstSaldoAFavor IsNot Nothing AndAlso Cls.lstSaldoAFavor.Count > 0)
 
         Me.mnuNoConfirmados.Enabled = hayNoConfirmados
