@@ -249,7 +249,6 @@ Public Class FrmRendiciones
         Me.colFechaRendicion.Visible = False
         Me.colCBU.Visible = False
         Me.colConfirmado.Visible = False
-        Me.colConfirmado.Visible = False
         Me.ColError.Visible = False
         Me.colNroTarjeta.Visible = False
         Me.colNroTarjetaNuevo.Visible = False
@@ -259,7 +258,6 @@ Public Class FrmRendiciones
         Finally
             Me.colFechaRendicion.Visible = True
             Me.colCBU.Visible = True
-            Me.colConfirmado.Visible = True
             Me.colConfirmado.Visible = True
             Me.ColError.Visible = True
             Me.colNroTarjeta.Visible = True
