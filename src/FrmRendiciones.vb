@@ -119,7 +119,7 @@ Public Class FrmRendiciones
 
     End Sub
 
-    Private Sub btnAceptar_Click(sender As Object, e As EventArgs) Handles btnConfirmar.Click
+    Private Sub btnConfirmar_Click(sender As Object, e As EventArgs) Handles btnConfirmar.Click
 
         If MessageBox.Show("Esta seguro que desea procesar la rendicón del Banco." & vbCrLf &
                            "Si es asi asegurese de que los archivos a procesar no esten siendo ocupados por otro programa. ", "Generación", MessageBoxButtons.YesNo, MessageBoxIcon.Information) = Windows.Forms.DialogResult.Yes Then
